@@ -5,7 +5,7 @@ Imports System.Text
 
 Module mFileDownloader
     Public WithEvents bwtGetFiles As New System.ComponentModel.BackgroundWorker
-    Public ServerAddress As String = "updates.example/Cobra"
+    Public ServerAddress As String = My.Settings.ServerAddress
     Public loadMessage As String = "Cobra Show Creator.."
     Public exeName As String = "CSC Launcher"
     Public fileLauncherName As String = "Cobra Show Creator Launcher"

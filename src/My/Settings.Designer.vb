@@ -43,6 +43,15 @@ Namespace My
                 Return defaultInstance
             End Get
         End Property
+
+        <Global.System.Configuration.ApplicationScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("updates.example/Cobra")>  _
+        Public ReadOnly Property ServerAddress() As String
+            Get
+                Return CType(Me("ServerAddress"),String)
+            End Get
+        End Property
     End Class
 End Namespace
 
