@@ -98,6 +98,13 @@ Partial Public Class frmLoading
 #Region "Mouse Events"
 
     ''' <summary>
+    ''' Remembers where the drag started, so the MouseMove handlers move the form by the pointer's travel.
+    ''' </summary>
+    Private Sub frmLoading_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles Me.MouseDown, PictureBox1.MouseDown, Label1.MouseDown, lblUpdateText.MouseDown, lblStatus.MouseDown
+        LastClick = e.Location
+    End Sub
+
+    ''' <summary>
     ''' Child controls get their own MouseMove, so each draggable control repeats this handler to
     ''' move the borderless form.
     ''' </summary>

@@ -223,7 +223,7 @@ Module mFileDownloader
     Private Function IsInsideMainFolder(ByVal relativeName As String) As Boolean
         Try
             Dim basePath As String = Path.GetFullPath(cobraMainFolder & "\")
-            If Not basePath.EndsWith("\") Then basePath = basePath & "\"
+            If Not basePath.EndsWith(Path.DirectorySeparatorChar) Then basePath = basePath & Path.DirectorySeparatorChar
             Dim targetPath As String = Path.GetFullPath(cobraMainFolder & relativeName.Replace("/", "\"))
             Return targetPath.StartsWith(basePath, StringComparison.OrdinalIgnoreCase)
         Catch ex As Exception
@@ -301,7 +301,7 @@ Module mFileDownloader
 
                         frmLoading.Refresh()
                         System.Threading.Thread.Sleep(350)
-                        Shell("" & """" & cobraMainFolder & "\Cobra Show Creator" & """", AppWinStyle.NormalFocus, False, 10000)
+                        Shell("" & """" & cobraMainFolder & "\Cobra Show Creator.exe" & """", AppWinStyle.NormalFocus, False, 10000)
                     Else
                         messageForm = "There was a problem loading Cobra Show Creator.exe, File is missing or busy."
                         Dim messageForm1 As New frmMessageBox2
