@@ -29,20 +29,20 @@ Module mFileDownloader
 
             Dim myrequest As HttpWebRequest = HttpWebRequest.Create(dataLine)
             myrequest.Method = "GET"
-            myrequest.ReadWriteTimeout = 7
+            myrequest.ReadWriteTimeout = 7000
 
             Dim file As Stream = myrequest.GetResponse.GetResponseStream()
-            Dim objReader As New StreamReader(file)
+            Using objReader As New StreamReader(file)
 
-            Dim fullPath As String = ""
-            Dim fileList As New ArrayList
-            Do
-                fullPath = objReader.ReadLine()
-                If fullPath Is Nothing Then Exit Do
-                If fullPath.Trim.Length > 0 Then fileList.Add(fullPath)
-            Loop
-            objReader.Close()
-            Return fileList
+                Dim fullPath As String = ""
+                Dim fileList As New ArrayList
+                Do
+                    fullPath = objReader.ReadLine()
+                    If fullPath Is Nothing Then Exit Do
+                    If fullPath.Trim.Length > 0 Then fileList.Add(fullPath)
+                Loop
+                Return fileList
+            End Using
         Catch ex As Exception
             inetFlag = 1
             Return Nothing
@@ -156,24 +156,24 @@ Module mFileDownloader
                                 dir.Create()
                             End If
 
-                            Dim fs As New FileStream(cobraMainFolder & CType(e.Argument, ArrayList)(i).ToString().Replace("/", "\"), FileMode.Create)
-                            Do
-                                If bwtGetFiles.CancellationPending = True Then
-                                    Exit Do
-                                Else
-                                    'Else keep doing our work
-                                    bytesReadSize = myresponse.GetResponseStream().Read(reader, 0, 4096)
-                                    bytesRead = bytesRead + bytesReadSize
-                                    If bwtGetFiles.WorkerReportsProgress = True Then
-                                        bwtGetFiles.ReportProgress(CInt(bytesRead * 100 / fileSize), "Percentage")
+                            Using fs As New FileStream(cobraMainFolder & CType(e.Argument, ArrayList)(i).ToString().Replace("/", "\"), FileMode.Create)
+                                Do
+                                    If bwtGetFiles.CancellationPending = True Then
+                                        Exit Do
+                                    Else
+                                        'Else keep doing our work
+                                        bytesReadSize = myresponse.GetResponseStream().Read(reader, 0, 4096)
+                                        bytesRead = bytesRead + bytesReadSize
+                                        If bwtGetFiles.WorkerReportsProgress = True AndAlso fileSize > 0 Then
+                                            bwtGetFiles.ReportProgress(CInt(bytesRead * 100 / fileSize), "Percentage")
+                                        End If
+                                        If bytesReadSize = 0 Then Exit Do
+                                        fs.Write(reader, 0, bytesReadSize)
+                                        If loopCount >= 10000 Then loopCount = 0
                                     End If
-                                    If bytesReadSize = 0 Then Exit Do
-                                    fs.Write(reader, 0, bytesReadSize)
-                                    If loopCount >= 10000 Then loopCount = 0
-                                End If
-                            Loop
+                                Loop
 
-                            fs.Close()
+                            End Using
 
                             'Set it to the downloaded file date, this will define if an update is needed
                             Dim file2 As New FileInfo(cobraMainFolder & CType(e.Argument, ArrayList)(i).ToString().Replace("/", "\"))
@@ -191,6 +191,8 @@ Module mFileDownloader
                     myresponse.GetResponseStream().Close()
                     myrequest = Nothing
                 Catch ex As Exception
+                    debugMsgList.Add(Now.ToString & ": " & ex.Message)
+                    If myresponse IsNot Nothing Then myresponse.Close()
                 End Try
 
                 'Update the overall Percentage bar

@@ -63,6 +63,14 @@ Public Class JobTests
     End Sub
 
     <Fact>
+    Public Sub Update_OverSlowConnection_FetchesListAndLaunches()
+        RegisterFlash()
+        RunSplash(New SlowRelay(server.Address).Address, Function(splash) Finished("LAUNCHING....")(splash) OrElse Opened.Count > 0)
+        Assert.Empty(Opened)
+        Assert.True(Ran(folder, "Cobra Show Creator.exe"))
+    End Sub
+
+    <Fact>
     Public Sub Launch_StartsMainProgramWhenWorkerCompletes()
         RegisterFlash()
         RunSplash(server.Address, Finished("LAUNCHING...."))

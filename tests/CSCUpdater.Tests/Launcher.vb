@@ -46,6 +46,47 @@ Public Class StubServer
     End Sub
 End Class
 
+''' <summary>
+''' Relays each request to the stub server and holds back each answer's body for 200 ms after its
+''' headers, as a slow network link does.
+''' </summary>
+Public Class SlowRelay
+    Public ReadOnly Address As String
+    Private ReadOnly listener As New TcpListener(IPAddress.Loopback, 0)
+
+    Public Sub New(ByVal target As String)
+        listener.Start()
+        Address = "127.0.0.1:" & CType(listener.LocalEndpoint, IPEndPoint).Port
+        Dim relaying As New Thread(Sub() Relay(CInt(target.Split(":"c)(1)))) With {.IsBackground = True}
+        relaying.Start()
+    End Sub
+
+    Private Sub Relay(ByVal port As Integer)
+        Do
+            Try
+                Using client As TcpClient = listener.AcceptTcpClient(), upstream As New TcpClient("127.0.0.1", port)
+                    Dim request As New StreamReader(client.GetStream(), Text.Encoding.ASCII)
+                    Dim head As String = ""
+                    Do
+                        Dim line As String = request.ReadLine()
+                        head &= line & vbCrLf
+                        If String.IsNullOrEmpty(line) Then Exit Do
+                    Loop
+                    upstream.GetStream().Write(Text.Encoding.ASCII.GetBytes(head), 0, head.Length)
+                    Dim answer As New MemoryStream
+                    upstream.GetStream().CopyTo(answer)
+                    Dim bytes As Byte() = answer.ToArray()
+                    Dim bodyStart As Integer = Text.Encoding.ASCII.GetString(bytes).IndexOf(vbCrLf & vbCrLf) + 4
+                    client.GetStream().Write(bytes, 0, bodyStart)
+                    Thread.Sleep(200)
+                    client.GetStream().Write(bytes, bodyStart, bytes.Length - bodyStart)
+                End Using
+            Catch ex As Exception
+            End Try
+        Loop
+    End Sub
+End Class
+
 <CollectionDefinition("Launcher")>
 Public Class LauncherCollection
     Implements ICollectionFixture(Of StubServer)
