@@ -75,12 +75,13 @@ Partial Public Class frmLoading
         ' Reads the Flash ProgID's CLSID and then that class's InprocServer32 path. If either key
         ' is absent, OpenSubKey returns Nothing and this throws; the Catch in the Shown handler
         ' treats that as Flash missing.
-        Dim regKeyFlash As RegistryKey = Registry.ClassesRoot.OpenSubKey("ShockwaveFlash.ShockwaveFlash\CLSID", False)
-        Dim ClassId As String = regKeyFlash.GetValue("").ToString()
-        regKeyFlash.Close()
-        Dim regKeyActiveX As RegistryKey = Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE\Classes\CLSID\{0}\InprocServer32", ClassId), False)
-        flash = regKeyActiveX.GetValue("").ToString()
-        regKeyActiveX.Close()
+        Dim ClassId As String
+        Using regKeyFlash As RegistryKey = Registry.ClassesRoot.OpenSubKey("ShockwaveFlash.ShockwaveFlash\CLSID", False)
+            ClassId = regKeyFlash.GetValue("").ToString()
+        End Using
+        Using regKeyActiveX As RegistryKey = Registry.LocalMachine.OpenSubKey(String.Format("SOFTWARE\Classes\CLSID\{0}\InprocServer32", ClassId), False)
+            flash = regKeyActiveX.GetValue("").ToString()
+        End Using
         Return flash
     End Function
 
