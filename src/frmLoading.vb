@@ -14,7 +14,7 @@ Partial Public Class frmLoading
         Opacity = 0
     End Sub
 
-    Private Sub frmUpdater_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
+    Private Sub frmLoading_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Shown
         Try
             Dim currentFlash As String = ""
             Dim fileExtension = ""
@@ -47,8 +47,8 @@ Partial Public Class frmLoading
                 pbFlashError.Visible = True
                 ' 1 marks Flash missing and 0 marks it found.
                 flashFlag = 1
-                Dim errorx As New frmMessageBoxFlash
-                errorx.ShowDialog()
+                Dim flashDialog As New frmMessageBoxFlash
+                flashDialog.ShowDialog()
             Else
                 flashFlag = 0
                 mFileDownloader.CheckFileDates(Nothing)
@@ -61,8 +61,8 @@ Partial Public Class frmLoading
             btnDownloadFlash.Visible = True
             pbFlashError.Visible = True
             flashFlag = 1
-            Dim errorx As New frmMessageBoxFlash
-            errorx.ShowDialog()
+            Dim flashDialog As New frmMessageBoxFlash
+            flashDialog.ShowDialog()
 
         End Try
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' The dialog for a failed launch; it shows messageForm as frmMessageBox does.
+''' The dialog for a failed launch; it shows messageText as frmMessageBox does.
 ''' </summary>
 Public Class frmMessageBox2
     Inherits frmMessageBox

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Tells the user that Flash Player is missing; nothing sets messageForm first, so it holds its own text.
+''' Tells the user that Flash Player is missing; nothing sets messageText first, so it holds its own text.
 ''' </summary>
 Public Class frmMessageBoxFlash
     Inherits frmMessageBox

@@ -12,10 +12,10 @@ Module mFileDownloader
     Public cobraMainFolder As String = My.Application.Info.DirectoryPath
     Public osType As String = ""
     Public inetFlag As Integer = 0
-    Public messageForm As String
+    Public messageText As String
 
     Public Function GetFileList() As ArrayList
-        Dim dataLine As String = ""
+        Dim fileListUrl As String = ""
         Try
 
             If IntPtr.Size = 8 Then osType = "x64"
@@ -24,10 +24,10 @@ Module mFileDownloader
                 MessageBox.Show("OS Architecture x86, or 64bit not detected, Currently only Windows OS XP and above are supported.")
             End If
 
-            If frmLoading.flashFlag = 0 Then dataLine = "http://" & ServerAddress & "/Updater/" & osType & "/FileListCSC.txt" 'Cobra Show Creator
-            If frmLoading.flashFlag = 1 Then dataLine = "http://" & ServerAddress & "/Updater/" & osType & "/FileListFlash.txt" 'Flash Player
+            If frmLoading.flashFlag = 0 Then fileListUrl = "http://" & ServerAddress & "/Updater/" & osType & "/FileListCSC.txt" 'Cobra Show Creator
+            If frmLoading.flashFlag = 1 Then fileListUrl = "http://" & ServerAddress & "/Updater/" & osType & "/FileListFlash.txt" 'Flash Player
 
-            Dim myrequest As HttpWebRequest = HttpWebRequest.Create(dataLine)
+            Dim myrequest As HttpWebRequest = HttpWebRequest.Create(fileListUrl)
             myrequest.Method = "GET"
             myrequest.ReadWriteTimeout = 7000
 
@@ -74,7 +74,7 @@ Module mFileDownloader
         Dim downloadFile As Boolean = False
         Dim fileSize As Integer = 0
         Dim bytesRead As Integer = 0
-        Dim reader(4095) As Byte
+        Dim buffer(4095) As Byte
         Dim bytesReadSize As Integer = 0
         Dim loopCount As Integer = 0
         Dim lastModDtm As Date
@@ -162,13 +162,13 @@ Module mFileDownloader
                                         Exit Do
                                     Else
                                         'Else keep doing our work
-                                        bytesReadSize = myresponse.GetResponseStream().Read(reader, 0, 4096)
+                                        bytesReadSize = myresponse.GetResponseStream().Read(buffer, 0, 4096)
                                         bytesRead = bytesRead + bytesReadSize
                                         If bwtGetFiles.WorkerReportsProgress = True AndAlso fileSize > 0 Then
                                             bwtGetFiles.ReportProgress(CInt(bytesRead * 100 / fileSize), "Percentage")
                                         End If
                                         If bytesReadSize = 0 Then Exit Do
-                                        fs.Write(reader, 0, bytesReadSize)
+                                        fs.Write(buffer, 0, bytesReadSize)
                                         If loopCount >= 10000 Then loopCount = 0
                                     End If
                                 Loop
@@ -269,14 +269,14 @@ Module mFileDownloader
                             frmLoading.Refresh()
                             System.Threading.Thread.Sleep(350)
 
-                            messageForm = "You will need to restart Cobra Show Creator upon Flash Player installtion."
+                            messageText = "You will need to restart Cobra Show Creator upon Flash Player installtion."
                             Dim messageForm1 As New frmMessageBox
                             messageForm1.ShowDialog()
 
                             frmLoading.Close()
                             Process.Start("" & cobraMainFolder & "\install_flash_player.exe")
                         Else
-                            messageForm = "There was a problem loading Flash Player, please try again."
+                            messageText = "There was a problem loading Flash Player, please try again."
                             Dim messageForm1 As New frmMessageBox
                             messageForm1.ShowDialog()
                         End If
@@ -305,14 +305,14 @@ Module mFileDownloader
                         System.Threading.Thread.Sleep(350)
                         Shell("" & """" & cobraMainFolder & "\Cobra Show Creator.exe" & """", AppWinStyle.NormalFocus, False, 10000)
                     Else
-                        messageForm = "There was a problem loading Cobra Show Creator.exe, File is missing or busy."
+                        messageText = "There was a problem loading Cobra Show Creator.exe, File is missing or busy."
                         Dim messageForm1 As New frmMessageBox2
                         messageForm1.ShowDialog()
                     End If
                 End If
             End If
         Catch ex As Exception
-            messageForm = ex.Message
+            messageText = ex.Message
             Dim messageForm1 As New frmMessageBox2
             messageForm1.ShowDialog()
         End Try
@@ -321,9 +321,9 @@ Module mFileDownloader
     Public Sub AddToFirewall(ByVal stFileDescription As String, ByVal stFilePath As String)
         Try
             'gets the file type in which to authorize
-            Dim NetFwTypeArray As System.Type = System.Type.GetTypeFromProgID("HnetCfg.FwAuthorizedApplication")
+            Dim NetFwAppType As System.Type = System.Type.GetTypeFromProgID("HnetCfg.FwAuthorizedApplication")
             'create an instance of the object
-            Dim BSPFWProgram As NetFwTypeLib.INetFwAuthorizedApplication = CType(Activator.CreateInstance(NetFwTypeArray), NetFwTypeLib.INetFwAuthorizedApplication)
+            Dim BSPFWProgram As NetFwTypeLib.INetFwAuthorizedApplication = CType(Activator.CreateInstance(NetFwAppType), NetFwTypeLib.INetFwAuthorizedApplication)
             'set the name of the application
             BSPFWProgram.Name = stFileDescription
             'set the path of the application
@@ -333,9 +333,9 @@ Module mFileDownloader
             'set the scope to all
             BSPFWProgram.Scope = NetFwTypeLib.NET_FW_SCOPE_.NET_FW_SCOPE_ALL
             'get the firewall manager type
-            Dim NetFwMgrArray As System.Type = System.Type.GetTypeFromProgID("HnetCfg.FwMgr")
+            Dim NetFwMgrType As System.Type = System.Type.GetTypeFromProgID("HnetCfg.FwMgr")
             'create an instance of the object
-            Dim FwMgr As NetFwTypeLib.INetFwMgr = CType(Activator.CreateInstance(NetFwMgrArray), NetFwTypeLib.INetFwMgr)
+            Dim FwMgr As NetFwTypeLib.INetFwMgr = CType(Activator.CreateInstance(NetFwMgrType), NetFwTypeLib.INetFwMgr)
             'get the profile
             Dim FireWallProfile As NetFwTypeLib.INetFwAuthorizedApplications = FwMgr.LocalPolicy.CurrentProfile.AuthorizedApplications
             'add the application to the profile
@@ -347,11 +347,11 @@ Module mFileDownloader
 
     Public Function MD5CalcFile(ByVal strPath As String) As String
         Try
-            Dim cdg As New System.Security.Cryptography.MD5CryptoServiceProvider
+            Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider
             Dim CurrentFile As Stream = New FileStream(strPath, FileMode.Open, FileAccess.Read)
-            Dim bytes() As Byte = cdg.ComputeHash(CurrentFile)
+            Dim bytes() As Byte = md5.ComputeHash(CurrentFile)
             CurrentFile.Close()
-            CurrentFile = Nothing : cdg = Nothing
+            CurrentFile = Nothing : md5 = Nothing
             Return ByteArrayToString(bytes)
         Catch ex As Exception
             Return Nothing
@@ -360,10 +360,10 @@ Module mFileDownloader
 
     Public Function MD5CalcFile_http(ByVal objReader As Stream) As String
         Try
-            Dim cdg As New System.Security.Cryptography.MD5CryptoServiceProvider
-            Dim bytes() As Byte = cdg.ComputeHash(objReader)
+            Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider
+            Dim bytes() As Byte = md5.ComputeHash(objReader)
             objReader.Close()
-            objReader = Nothing : cdg = Nothing
+            objReader = Nothing : md5 = Nothing
             Return ByteArrayToString(bytes)
         Catch ex As Exception
             Return Nothing
