@@ -153,6 +153,5 @@ Partial Public Class frmLoading
 
     Private Sub btnCloseX_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCloseX.Click
         Me.Close()
-        Exit Sub
     End Sub
 End Class

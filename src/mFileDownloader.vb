@@ -84,7 +84,7 @@ Module mFileDownloader
             debugMsgList.Add(Now.ToString & ": Checking for updates to the Cobra Show Creator...")
 
             If bwtGetFiles.WorkerReportsProgress Then
-                bwtGetFiles.ReportProgress((CType(e.Argument, ArrayList).Count), "Overall Percentage Max")
+                bwtGetFiles.ReportProgress(CType(e.Argument, ArrayList).Count, "Overall Percentage Max")
                 debugMsgList.Add(Now.ToString & ": Number of files to check (" & CType(e.Argument, ArrayList).Count.ToString & ")")
             End If
 
@@ -116,7 +116,7 @@ Module mFileDownloader
 
                             Dim file1 As New FileInfo(cobraMainFolder & CType(e.Argument, ArrayList)(i).ToString().Replace("/", "\"))
 
-                            If file1.Name.ToLower = "options.conf".ToLower Then
+                            If file1.Name.ToLower = "options.conf" Then
                             Else
                                 If file1.LastWriteTime <> myresponse.LastModified Then
                                     downloadFile = True
@@ -177,7 +177,7 @@ Module mFileDownloader
 
                             'Set it to the downloaded file date, this will define if an update is needed
                             Dim file2 As New FileInfo(cobraMainFolder & CType(e.Argument, ArrayList)(i).ToString().Replace("/", "\"))
-                            file2.LastWriteTime = DateTime.Parse(myresponse.LastModified.ToString)
+                            file2.LastWriteTime = myresponse.LastModified
                             debugMsgList.Add("Done")
                         End If
                     Else
@@ -189,7 +189,6 @@ Module mFileDownloader
                     End If
 
                     myresponse.GetResponseStream().Close()
-                    myrequest = Nothing
                 Catch ex As Exception
                     debugMsgList.Add(Now.ToString & ": " & ex.Message)
                     If myresponse IsNot Nothing Then myresponse.Close()
@@ -212,7 +211,6 @@ Module mFileDownloader
                     For i As Integer = 0 To debugMsgList.Count - 1
                         sw.WriteLine(debugMsgList(i).ToString)
                     Next
-                    sw.Close()
                 End Using
             Catch ex As Exception
                 'Nothing if log file fails to write.
@@ -274,7 +272,7 @@ Module mFileDownloader
                             messageForm1.ShowDialog()
 
                             frmLoading.Close()
-                            Process.Start("" & cobraMainFolder & "\install_flash_player.exe")
+                            Process.Start(cobraMainFolder & "\install_flash_player.exe")
                         Else
                             messageText = "There was a problem loading Flash Player, please try again."
                             Dim messageForm1 As New frmMessageBox
@@ -298,12 +296,12 @@ Module mFileDownloader
                             frmLoading.pbNoNet.Visible = True
                         End If
 
-                        AddToFirewall(fileLauncherName, (cobraMainFolder & "\" & exeName & ".exe"))
-                        AddToFirewall("Cobra Show Creator", (cobraMainFolder & "\Cobra Show Creator.exe"))
+                        AddToFirewall(fileLauncherName, cobraMainFolder & "\" & exeName & ".exe")
+                        AddToFirewall("Cobra Show Creator", cobraMainFolder & "\Cobra Show Creator.exe")
 
                         frmLoading.Refresh()
                         System.Threading.Thread.Sleep(350)
-                        Shell("" & """" & cobraMainFolder & "\Cobra Show Creator.exe" & """", AppWinStyle.NormalFocus, False, 10000)
+                        Shell("""" & cobraMainFolder & "\Cobra Show Creator.exe" & """", AppWinStyle.NormalFocus, False, 10000)
                     Else
                         messageText = "There was a problem loading Cobra Show Creator.exe, File is missing or busy."
                         Dim messageForm1 As New frmMessageBox2
@@ -351,7 +349,6 @@ Module mFileDownloader
             Dim CurrentFile As Stream = New FileStream(strPath, FileMode.Open, FileAccess.Read)
             Dim bytes() As Byte = md5.ComputeHash(CurrentFile)
             CurrentFile.Close()
-            CurrentFile = Nothing : md5 = Nothing
             Return ByteArrayToString(bytes)
         Catch ex As Exception
             Return Nothing
@@ -363,7 +360,6 @@ Module mFileDownloader
             Dim md5 As New System.Security.Cryptography.MD5CryptoServiceProvider
             Dim bytes() As Byte = md5.ComputeHash(objReader)
             objReader.Close()
-            objReader = Nothing : md5 = Nothing
             Return ByteArrayToString(bytes)
         Catch ex As Exception
             Return Nothing
@@ -378,7 +374,7 @@ Module mFileDownloader
             For i = 0 To arrInput.Length - 1
                 hexBuilder.Append(arrInput(i).ToString("X2"))
             Next
-            Return (hexBuilder.ToString.ToLower)
+            Return hexBuilder.ToString.ToLower
         Catch ex As Exception
             Return Nothing
         End Try
